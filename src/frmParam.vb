@@ -23,7 +23,7 @@ Public Class frmParam
         End If
         ' On a bad interval nothing is saved and the dialog stays open.
         If sw = False Then
-            MsgBox("監視間隔の設定が正しくありません。", MsgBoxStyle.OkOnly, "Process Runnning Monitor Personal")
+            MsgBox("監視間隔の設定が正しくありません。", MsgBoxStyle.OkOnly, Title)
         Else
             WatchIntvl = intvl
             WatchFirst = "0"
@@ -32,11 +32,11 @@ Public Class frmParam
             End If
             ' All settings are written to the registry before any table loads, so a path to a
             ' missing file is still stored.
-            SetReg("Software\ProcessRunningMonitor\Personal", "WatchFirst", WatchFirst)
+            SetReg(RegKey, RegWatchFirst, WatchFirst)
             WatchIntvl = intvl
-            SetReg("Software\ProcessRunningMonitor\Personal", "WatchIntvl", WatchIntvl.ToString())
+            SetReg(RegKey, RegWatchIntvl, WatchIntvl.ToString())
             CSVPath = Me.txtCSV.Text
-            SetReg("Software\ProcessRunningMonitor\Personal", "CSVPath", CSVPath)
+            SetReg(RegKey, RegCSVPath, CSVPath)
 
             If CSVPath <> "" Then
                 If IO.File.Exists(CSVPath) Then
@@ -56,13 +56,13 @@ Public Class frmParam
             'プロセストラップスイッチ
             TrapSw = Me.RBTrY.Checked
             If TrapSw = True Then
-                SetReg("Software\ProcessRunningMonitor\Personal", "TrapSW", "Y")
+                SetReg(RegKey, RegTrapSw, "Y")
             Else
-                SetReg("Software\ProcessRunningMonitor\Personal", "TrapSW", "N")
+                SetReg(RegKey, RegTrapSw, "N")
             End If
             'プロセストラップCSV定義ファイルパス
             TrapCSV = Me.txtTrap.Text
-            SetReg("Software\ProcessRunningMonitor\Personal", "TrapCSV", TrapCSV)
+            SetReg(RegKey, RegTrapCSV, TrapCSV)
 
             If TrapCSV <> "" Then
                 If IO.File.Exists(TrapCSV) Then
@@ -89,13 +89,13 @@ Public Class frmParam
             '特定プロセスで大文字と小文字の区別
             CaseSw = Me.RBcaseY.Checked
             If CaseSw = True Then
-                SetReg("Software\ProcessRunningMonitor\Personal", "CaseSW", "Y")
+                SetReg(RegKey, RegCaseSw, "Y")
             Else
-                SetReg("Software\ProcessRunningMonitor\Personal", "CaseSW", "N")
+                SetReg(RegKey, RegCaseSw, "N")
             End If
             '特定プロセス監視対象除外定義ファイルパス
             ExceptTxt = Me.txtExcept.Text
-            SetReg("Software\ProcessRunningMonitor\Personal", "ExceptionText", ExceptTxt)
+            SetReg(RegKey, RegExceptTxt, ExceptTxt)
 
             If ExceptTxt <> "" Then
                 If IO.File.Exists(ExceptTxt) Then
