@@ -25,7 +25,6 @@ Public Class frmParam
         If sw = False Then
             MsgBox("監視間隔の設定が正しくありません。", MsgBoxStyle.OkOnly, Title)
         Else
-            WatchIntvl = intvl
             WatchFirst = "0"
             If Me.rbY.Checked Then
                 WatchFirst = "1"
