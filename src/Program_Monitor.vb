@@ -202,7 +202,13 @@ Module Program_Monitor
         For Each Process In Processes
             RunTblWk = RunTblWk + 1
             ReDim Preserve RunTblWk2(RunTblWk)
-            RunTblWk2(RunTblWk) = Process.ProcessName
+            Try
+                RunTblWk2(RunTblWk) = Process.ProcessName
+            Catch ex As InvalidOperationException
+                ' Mono reads the name only now, and a process that has ended since GetProcesses
+                ' has none; it is left out.
+                RunTblWk = RunTblWk - 1
+            End Try
         Next Process
         ' The process snapshot is taken before this wait, so the mutex covers only the matching
         ' against the exclusion table.
