@@ -73,6 +73,9 @@ Public Class FormTests
                 TrapTblDispCnt = 0
                 Dim p As Process = Process.Start(exe, "300")
                 Try
+                    Do While Process.GetProcessesByName("prmsleep").Length = 0
+                        Threading.Thread.Sleep(10)
+                    Loop
                     frm.WatchProcess()
                 Finally
                     p.Kill()
